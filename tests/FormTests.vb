@@ -8,10 +8,19 @@ Imports UnitVM
 ''' </summary>
 Public Class FormTests
 
-    <Fact>
-    Public Sub LoadJoinsTheChartWithFourUnitSeries()
+    ''' <summary>
+    ''' The main window as the program opens it, on units that no earlier test has set.
+    ''' </summary>
+    Private Shared Function OpenMainForm() As frmMain
+        Array.Clear(gMeasUnitData, 0, gMeasUnitData.Length)
         Dim frm As frmMain = UnitVM.My.MyProject.Forms.frmMain
         frm.Show()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub LoadJoinsTheChartWithFourUnitSeries()
+        Dim frm As frmMain = OpenMainForm()
         Try
             Assert.Same(frm.Chart1, MyChart)
             Dim series = MyChart.Series.Cast(Of Series)()
