@@ -61,6 +61,14 @@ Partial Class frmMain
         Me.rbXElapsed = New System.Windows.Forms.RadioButton()
         Me.lblXRange = New System.Windows.Forms.Label()
         Me.cmbXRange = New System.Windows.Forms.ComboBox()
+        Me.lblMemo = New System.Windows.Forms.Label()
+        Me.txtMemo = New System.Windows.Forms.TextBox()
+        Me.btnSave = New System.Windows.Forms.Button()
+        Me.btnPrint = New System.Windows.Forms.Button()
+        Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog()
+        Me.PageSetupDialog1 = New System.Windows.Forms.PageSetupDialog()
+        Me.PrintDocument1 = New System.Drawing.Printing.PrintDocument()
+        Me.PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog()
         Me.tmrMeas = New System.Windows.Forms.Timer(Me.components)
         Me.tmrGraph = New System.Windows.Forms.Timer(Me.components)
         Me.grpUnit.SuspendLayout()
@@ -389,11 +397,56 @@ Partial Class frmMain
         Me.cmbXRange.Size = New System.Drawing.Size(130, 20)
         Me.cmbXRange.TabIndex = 3
         '
+        'lblMemo
+        '
+        Me.lblMemo.Location = New System.Drawing.Point(500, 495)
+        Me.lblMemo.Name = "lblMemo"
+        Me.lblMemo.Size = New System.Drawing.Size(100, 15)
+        Me.lblMemo.TabIndex = 13
+        Me.lblMemo.Text = "メモ"
+        '
+        'txtMemo
+        '
+        Me.txtMemo.Location = New System.Drawing.Point(500, 512)
+        Me.txtMemo.Multiline = True
+        Me.txtMemo.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.txtMemo.Name = "txtMemo"
+        Me.txtMemo.Size = New System.Drawing.Size(280, 78)
+        Me.txtMemo.TabIndex = 14
+        '
+        'btnSave
+        '
+        Me.btnSave.Location = New System.Drawing.Point(790, 512)
+        Me.btnSave.Name = "btnSave"
+        Me.btnSave.Size = New System.Drawing.Size(95, 30)
+        Me.btnSave.TabIndex = 15
+        Me.btnSave.Text = "保存"
+        '
+        'btnPrint
+        '
+        Me.btnPrint.Location = New System.Drawing.Point(895, 512)
+        Me.btnPrint.Name = "btnPrint"
+        Me.btnPrint.Size = New System.Drawing.Size(95, 30)
+        Me.btnPrint.TabIndex = 16
+        Me.btnPrint.Text = "印刷"
+        '
+        'SaveFileDialog1
+        '
+        Me.SaveFileDialog1.Filter = "測定データ (*.dat)|*.dat|すべてのファイル (*.*)|*.*"
+        '
+        'PrintPreviewDialog1
+        '
+        Me.PrintPreviewDialog1.Name = "PrintPreviewDialog1"
+        '
         'frmMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1000, 600)
+        Me.Controls.Add(Me.btnPrint)
+        Me.Controls.Add(Me.btnSave)
+        Me.Controls.Add(Me.txtMemo)
+        Me.Controls.Add(Me.lblMemo)
         Me.Controls.Add(Me.grpXAxis)
         Me.Controls.Add(Me.grpYAxis)
         Me.Controls.Add(Me.trkCursor)
@@ -463,4 +516,12 @@ Partial Class frmMain
     Friend WithEvents cmbXRange As System.Windows.Forms.ComboBox
     Friend WithEvents tmrMeas As System.Windows.Forms.Timer
     Friend WithEvents tmrGraph As System.Windows.Forms.Timer
+    Friend WithEvents lblMemo As System.Windows.Forms.Label
+    Friend WithEvents txtMemo As System.Windows.Forms.TextBox
+    Friend WithEvents btnSave As System.Windows.Forms.Button
+    Friend WithEvents btnPrint As System.Windows.Forms.Button
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents PageSetupDialog1 As System.Windows.Forms.PageSetupDialog
+    Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
 End Class

@@ -139,12 +139,48 @@ Public Class frmMain
         '全範囲を表示
         cmbXRange.SelectedIndex = 1
         DispMeasGraph()
+        WriteBinaryfileN(gTempFilename)
     End Sub
 
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         If gMeasMainData.Measflg = True Then
             StopMeasure()
         End If
+        DeleteTempfile()
+    End Sub
+
+    '保存
+    Private Sub btnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSave.Click
+        If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If SaveMeasFile(SaveFileDialog1.FileName) = False Then
+                DispErrorMessage("ファイルを保存できませんでした")
+            End If
+        End If
+    End Sub
+
+    'メモの各行を記録用メモへ（残りは空文字列）、測定データを書き込む
+    Friend Function SaveMeasFile(ByVal fname As String) As Boolean
+        For i As Integer = 0 To FILEMEMOMAX - 1
+            gMeasMainData.FileMemo(i) = If(i < txtMemo.Lines.Length, txtMemo.Lines(i), "")
+        Next
+        Return WriteBinaryfileN(fname)
+    End Function
+
+    '印刷（レイアウトは横 232mm に及ぶため用紙は横向きから）
+    Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPrint.Click
+        PrintDocument1.DefaultPageSettings.Landscape = True
+        PrintSetting(PageSetupDialog1, PrintDocument1, PrintPreviewDialog1)
+    End Sub
+
+    '印刷ページ：用紙の幅と高さ(mm)、グラフ画像
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        'PaperSize は 1/100 インチ。Mono では横向きでも PageBounds は縦のまま
+        Dim w As Single = e.PageSettings.PaperSize.Width * 0.254F
+        Dim h As Single = e.PageSettings.PaperSize.Height * 0.254F
+        mPrPaperW = If(e.PageSettings.Landscape, h, w)
+        mPrPaperH = If(e.PageSettings.Landscape, w, h)
+        PrintSetGraphImage(GetMeasGraphImage(), GetMultGrsize())
+        PrintMeasGraph(e)
     End Sub
 
     'グラフ表示：最新のデータ番号で終わる表示範囲

@@ -124,4 +124,52 @@ Public Class FormTests
         Assert.Equal("00:00:01.75", GetPastMeasTMStr(7))
     End Sub
 
+    <Fact>
+    Public Sub SaveWritesTheMeasurementAndMemoAndTheTempFileLastsUntilClose()
+        DeviceTests.UseUnits("0 2 1 2 3", "1 20 -4 -5")
+        Dim frm As frmMain = OpenMainForm()
+        Dim path As String = IO.Path.GetTempFileName()
+        Try
+            Measure(frm, True, 1000, 1500)
+            Assert.True(IO.File.Exists(gTempFilename))
+            frm.txtMemo.Lines = {"memo 1", "memo 2"}
+            Assert.True(frm.SaveMeasFile(path))
+            Using reader As New IO.BinaryReader(IO.File.OpenRead(path))
+                Assert.Equal(MYVERSTR & gMyVersion, reader.ReadString())
+                Assert.Equal(gMeasMainData.MeasStartDate.ToString("yyyy/M/d H:m:s"), reader.ReadString())
+                Assert.Equal({"memo 1", "memo 2", "", "", ""}, Enumerable.Range(0, FILEMEMOMAX).Select(Function(i) reader.ReadString()).ToArray())
+                Assert.True(reader.ReadBoolean())
+                Assert.Equal(1000, reader.ReadInt32())
+                Assert.False(reader.ReadBoolean())
+                Assert.Equal({1, 2, 0, 0}, reader.ReadBytes(UNITMAX))
+                For id As Integer = 0 To UNITMAX - 1
+                    Dim count As Integer = reader.ReadInt32()
+                    Assert.Equal(gMeasUnitData(id).vbuf.Cast(Of Double)(), Enumerable.Range(0, count).Select(Function(i) reader.ReadDouble()).ToArray())
+                Next
+            End Using
+            Assert.Equal({1.0, 2.0}, gMeasUnitData(0).vbuf.Cast(Of Double)())
+        Finally
+            frm.Close()
+            IO.File.Delete(path)
+        End Try
+        Assert.False(IO.File.Exists(gTempFilename))
+    End Sub
+
+    <Fact>
+    Public Sub PrintGivesOnePageWithTheChartsImage()
+        Dim frm As frmMain = OpenMainForm()
+        Try
+            Dim preview As New Printing.PreviewPrintController
+            frm.PrintDocument1.DefaultPageSettings.Landscape = True
+            frm.PrintDocument1.PrintController = preview
+            frm.PrintDocument1.Print()
+            Dim page As Bitmap = Assert.Single(preview.GetPreviewPageInfo()).Image
+            ' The chart's background colour reaches the page only through the chart's image.
+            Assert.True(Enumerable.Range(0, page.Height \ 5).Any(Function(j) Enumerable.Range(0, page.Width \ 5).Any(
+                Function(i) page.GetPixel(i * 5, j * 5).ToArgb() = Color.LightCyan.ToArgb())))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
 End Class
