@@ -67,7 +67,9 @@ Public Class frmMain
         gMeasMainData.averNum = gSetData.averNum
 
         InitMeasureParam()
+        'オープンできたユニットも閉じる
         If DeviceOpen() = False Then
+            DeviceClose()
             Return
         End If
         ClearChartGraph()
