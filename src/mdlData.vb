@@ -233,9 +233,9 @@ Module mdlData
         Dim rtn As Short
         Dim didx(150) As Byte
 
-        dcount = 128
         For ni As Short = 0 To UNITMAX - 1
             If gSetData.unitset(ni).measflg = True Then
+                dcount = 128
                 rtn = TUSBSVM.Tusbs01vm_Get_Datas(ni, ndata, didx, dcount)
                 If rtn <> 0 Then
                     Exit For
@@ -301,9 +301,9 @@ Module mdlData
                 strTm = tmDate.ToString("yyyy/MM/dd") & vbCrLf & tmDate.ToString("HH:mm:ss")
             Else
                 Dim nsec As Double = nsecs / 1000
-                Dim s_secs As String = Format(nsec, "0.00")
-                ' The split expects "." as the decimal separator produced by Format in the current
-                ' culture.
+                Dim s_secs As String = nsec.ToString("0.00", Globalization.CultureInfo.InvariantCulture)
+                ' The split expects "." as the decimal separator, which the invariant culture gives
+                ' whatever the current culture.
                 Dim s_sec() As String = s_secs.Split(".")
                 Dim span As TimeSpan = New TimeSpan(0, 0, CLng(s_sec(0)))
                 strTm = span.ToString()

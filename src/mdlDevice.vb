@@ -10,7 +10,8 @@ Module mdlDevice
         Dim rtn As Boolean = True
         Dim vtype As Byte
 
-        ' 99 stays only if no unit was tried, which is reported as "no unit specified".
+        ' 99 with no failure stays only if no unit was tried, which is reported as "no unit
+        ' specified".
         Dim rcode As Short = 99
         Try
             For nid As Short = 0 To UNITMAX - 1
@@ -42,7 +43,7 @@ Module mdlDevice
                     End If
                 End If
             Next
-            If rcode = 99 Then
+            If rtn = True And rcode = 99 Then
                 DispOKMessage("使用ユニットの指定がありません")
                 rtn = False
             End If

@@ -129,7 +129,6 @@ Module mdlMyChart
                 If i < 4 Then
                     If gMeasUnitData(i).msetting.measflg = True Then
                         .Series(i).LegendText = "ID" & i.ToString & " " & GetVMTypeString(gMeasUnitData(i).msetting.VmTypeFlg)
-                        .Series.Item(i).LegendText = "ID" & i.ToString
                     End If
                 Else
                     .Series.Item(i).LegendText = "  "

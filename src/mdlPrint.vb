@@ -246,6 +246,8 @@ Module mdlPrint
         ypos = ypos + 5
         strw = frmMain.lblDataCursor.Text
         mGr.DrawString(strw, gPrFont10R, styp, CInt(xpos + 2), ypos)
+
+        styp.Dispose()
     End Sub
 
 End Module

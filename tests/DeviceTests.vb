@@ -69,6 +69,12 @@ Public Class DeviceTests
             Next
             Assert.All(gMeasUnitData(0).vbuf.Cast(Of Double)(), Sub(v) Assert.Equal(2.0, v))
             Assert.All(gMeasUnitData(1).vbuf.Cast(Of Double)(), Sub(v) Assert.Equal(25.0, v))
+            ' ID0's sampling restarts, so it hands over no sample; ID1 still hands over those waiting.
+            Threading.Thread.Sleep(500)
+            TUSBSVM.Tusbs01vm_Start_Sample(0, 50)
+            Dim before As Integer = gMeasUnitData(1).vbuf.Count
+            Assert.Equal(0S, GetDevMeasureData())
+            Assert.True(gMeasUnitData(1).vbuf.Count > before)
         Finally
             DeviceClose()
         End Try

@@ -122,6 +122,14 @@ Public Class FormTests
         Assert.Equal("2026/01/02" & vbCrLf & "03:04:06", GetPastMeasTMStr(7))
         grXAxisflg = 1
         Assert.Equal("00:00:01.75", GetPastMeasTMStr(7))
+        ' A culture whose decimal separator is a comma gives the same label.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal("00:00:01.75", GetPastMeasTMStr(7))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>
