@@ -117,7 +117,7 @@ Module mdlPrint
     End Sub
     Private Sub PrMeasSetting()
         Dim strce As SolidBrush
-        Dim sTitlex, sCont As String
+        Dim sTitlex As String
         Dim titleW, tPosX, tPosY, cPosX, cPosY, posofs As Integer
         Dim fmt As StringFormat
         Dim fmtsize As SizeF
@@ -245,7 +245,7 @@ Module mdlPrint
 
         ypos = ypos + 5
         strw = frmMain.lblDataCursor.Text
-        mGr.DrawString(strw, gPrFont10R, styp, CInt(xpos + 2), ypos)
+        mGr.DrawString(strw, gPrFont10R, styp, xpos + 2, ypos)
 
         styp.Dispose()
     End Sub
