@@ -63,9 +63,9 @@ Module mdlMyChart
             ' Series index equals unit ID, and each unit has a fixed color.
             For i As Byte = 0 To UNITMAX - 1
                 .Series.Add(i)
-                .Series.Item(i).XValueType = DataVisualization.Charting.ChartValueType.Int32
+                .Series.Item(i).XValueType = ChartValueType.Int32
                 .Series.Item(i).ChartType = SeriesChartType.Line
-                .Series.Item(i).YValueType = DataVisualization.Charting.ChartValueType.Single
+                .Series.Item(i).YValueType = ChartValueType.Single
             Next
             .Series.Item(0).Color = Color.Red
             .Series.Item(1).Color = Color.Blue
@@ -126,7 +126,7 @@ Module mdlMyChart
         With MyChart
             For i As Byte = 0 To UNITMAX - 1
                 .Series.Item(i).Points.Clear()
-                If i < 4 Then
+                If i < UNITMAX Then
                     If gMeasUnitData(i).msetting.measflg = True Then
                         .Series(i).LegendText = "ID" & i.ToString & " " & GetVMTypeString(gMeasUnitData(i).msetting.VmTypeFlg)
                     End If
@@ -287,16 +287,8 @@ Module mdlMyChart
     End Function
     'グラフサイズの縦横比取得
     Public Function GetMultGrsize() As Single
-        Dim h As Integer
-        Dim w As Integer
-        Dim ret As Single = 1.0
-
-        h = MyChart.Height
-        w = MyChart.Width
         ' Integer operands are divided as Double, so a height of 0 gives infinity or NaN, not an
         ' exception.
-        ret = w / h
-
-        Return ret
+        Return MyChart.Width / MyChart.Height
     End Function
 End Module
