@@ -46,7 +46,7 @@ Module mdlData
     Public Sub InitMeasureParam()
 
         Dim vmaxL As New ArrayList
-        Dim vminsL As New ArrayList
+        Dim vminL As New ArrayList
         For i As Byte = 0 To UNITMAX - 1
             gMeasUnitData(i).vbuf.Clear()
             gMeasUnitData(i).averageData.dCnt = 0
@@ -60,7 +60,7 @@ Module mdlData
                 gMeasUnitData(i).vmin = DEFDATMIN1
             End If
             vmaxL.Add(gMeasUnitData(i).vmax)
-            vminsL.Add(gMeasUnitData(i).vmin)
+            vminL.Add(gMeasUnitData(i).vmin)
             gMeasUnitData(i).errflg = False
         Next
 
@@ -73,8 +73,8 @@ Module mdlData
         ' same defaults here, so the result equals those defaults.
         vmaxL.Sort()
         gMeasMainData.MeasDataMax = vmaxL.Item(vmaxL.Count - 1)
-        vminsL.Sort()
-        gMeasMainData.MeasDataMin = vminsL.Item(0)
+        vminL.Sort()
+        gMeasMainData.MeasDataMin = vminL.Item(0)
         gMeasMainData.DataCounter = 0
         gMeasMainData.Measflg = False
         gMeasMainData.TimerCounter = 0
@@ -120,11 +120,9 @@ Module mdlData
     'データ配列の中のデータの最大値と最小値を求める
     Private Sub GetIDDataMaxmin(ByRef datV As ArrayList, ByRef maxV As Single, ByRef minV As Single)
 
-        Dim datlist As New ArrayList
-
         ' The list is sorted as a clone so the stored sample order stays untouched. On an empty
         ' buffer, maxV and minV keep whatever values they had.
-        datlist = datV.Clone()
+        Dim datlist As ArrayList = datV.Clone()
         If datlist.Count > 0 Then
             datlist.Sort()
             minV = datlist.Item(0)
