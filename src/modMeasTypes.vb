@@ -3,7 +3,7 @@
 ''' </summary>
 Public Structure MeasSetting
     Public unitset() As UnitSetting
-    Public tmflg As Boolean         '時間指定：True、個数指定：File
+    Public tmflg As Boolean         '時間指定：True、個数指定：False
     Public tmInterval As Integer    'time :msec
     Public averflg As Boolean       '平均化
     Public averNum As Integer       'Averageの個数
@@ -52,7 +52,7 @@ Public Structure MeasMainData
     Public FileMemo() As String     '記録用メモ
 
     'Setting
-    Public tmflg As Boolean         '時間指定：True、個数指定：File
+    Public tmflg As Boolean         '時間指定：True、個数指定：False
     Public tmInterval As Integer    'time :msec
     Public averflg As Boolean       '平均化
     Public averNum As Integer       'Averageの個数
